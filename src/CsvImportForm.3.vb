@@ -62,7 +62,7 @@ Partial Public Class CsvImportForm
         Me.Text = gstrPGMID & "(" & gHeaderTitle & ")"
 
         CntHP.mcntHP_NAME(0) = gHeaderTitle
-        CntHP.mcntHP_NAME(1) = gstrName
+        CntHP.mcntHP_NAME(1) = gstrIni名称
         CntHP.mcntHP_NAME(2) = gstrVER
         CntHP.mcntHP_NAME(3) = "店舗番号:"
         ' Format "####0" shows zero as "0", which keeps CLng on this slot from failing.

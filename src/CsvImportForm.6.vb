@@ -402,6 +402,31 @@ Partial Public Class CsvImportForm
     End Function
 
     ''' <summary>
+    ''' Removes the OK files (name of slot 202 and "_yyyyMMdd.csv") of the OK folder dated more than
+    ''' the number of days in slot 202's flag field before today.
+    ''' </summary>
+    Private Sub SubOK_FIle_Delete()
+        Dim strDir As String = Path.GetDirectoryName(gstrOKFile)
+        Dim strHead As String = gudt項目Data(202).strName & "_"
+        Dim dteLimit As Date = Today.AddDays(-gudt項目Data(202).intFlag)
+        Dim dteFile As Date
+
+        If gudt項目Data(202).intFlag <= 0 OrElse Not Directory.Exists(strDir) Then Exit Sub
+
+        For Each strFile As String In Directory.GetFiles(strDir)
+            Dim strName As String = Path.GetFileName(strFile)
+            If strName.StartsWith(strHead, StringComparison.OrdinalIgnoreCase) AndAlso _
+               strName.Length = strHead.Length + 12 AndAlso _
+               strName.EndsWith(".csv", StringComparison.OrdinalIgnoreCase) AndAlso _
+               Date.TryParseExact(strName.Substring(strHead.Length, 8), "yyyyMMdd", Nothing, Globalization.DateTimeStyles.None, dteFile) Then
+                If dteFile < dteLimit Then
+                    File.Delete(strFile)
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Records each supplier, slip and line number combination in gdtbDenpGyo and returns False
     ''' when that combination was already recorded, so the first occurrence passes and every repeat
     ''' is flagged. Rows.Find needs the table's primary key to be these three columns in this order.

@@ -1,0 +1,36 @@
+' Stand-in for the maker's header panel (cntHaedPanel): title, name, version, store, terminal and operator.
+Namespace cntHaedPanel
+    Public Class cntHeadPanel
+        Inherits UserControl
+
+        ''' <summary>0 title, 1 name, 2 version, 3/4 store, 5/6 terminal, 7/8 operator code, 9 operator name</summary>
+        Public mcntHP_NAME(9) As String
+        Private ReadOnly mlbl(9) As Label
+
+        Public Sub New()
+            Me.Size = New Size(1012, 96)
+            Me.BackColor = Color.Navy
+            Dim rects() As Rectangle = {New Rectangle(8, 10, 500, 40), New Rectangle(520, 10, 300, 20), New Rectangle(830, 10, 170, 20),
+                New Rectangle(8, 62, 80, 24), New Rectangle(88, 62, 80, 24), New Rectangle(180, 62, 80, 24), New Rectangle(260, 62, 80, 24),
+                New Rectangle(360, 62, 70, 24), New Rectangle(430, 62, 70, 24), New Rectangle(500, 62, 300, 24)}
+            For i As Integer = 0 To 9
+                mlbl(i) = New Label With {.ForeColor = Color.White, .Bounds = rects(i), .Name = "lblHP" & i}
+                If i = 0 Then mlbl(i).Font = New Font(Me.Font.FontFamily, 18, FontStyle.Bold)
+                Me.Controls.Add(mlbl(i))
+            Next
+        End Sub
+
+        Public Sub mcntHP_Init()
+            For i As Integer = 0 To 9
+                mcntHP_NAME(i) = ""
+            Next
+            mcntHP_Disp()
+        End Sub
+
+        Public Sub mcntHP_Disp()
+            For i As Integer = 0 To 9
+                mlbl(i).Text = mcntHP_NAME(i)
+            Next
+        End Sub
+    End Class
+End Namespace
