@@ -10,9 +10,9 @@ Namespace cntHaedPanel
         Public Sub New()
             Me.Size = New Size(1012, 96)
             Me.BackColor = Color.Navy
-            Dim rects() As Rectangle = {New Rectangle(8, 10, 500, 40), New Rectangle(520, 10, 300, 20), New Rectangle(830, 10, 170, 20),
-                New Rectangle(8, 62, 80, 24), New Rectangle(88, 62, 80, 24), New Rectangle(180, 62, 80, 24), New Rectangle(260, 62, 80, 24),
-                New Rectangle(360, 62, 70, 24), New Rectangle(430, 62, 70, 24), New Rectangle(500, 62, 300, 24)}
+            Dim rects() As Rectangle = {New Rectangle(8, 10, 500, 40), New Rectangle(520, 14, 300, 20), New Rectangle(830, 14, 170, 20),
+                New Rectangle(320, 66, 80, 24), New Rectangle(400, 66, 60, 24), New Rectangle(470, 66, 80, 24), New Rectangle(550, 66, 60, 24),
+                New Rectangle(620, 66, 70, 24), New Rectangle(690, 66, 70, 24), New Rectangle(760, 66, 240, 24)}
             For i As Integer = 0 To 9
                 mlbl(i) = New Label With {.ForeColor = Color.White, .Bounds = rects(i), .Name = "lblHP" & i}
                 If i = 0 Then mlbl(i).Font = New Font(Me.Font.FontFamily, 18, FontStyle.Bold)

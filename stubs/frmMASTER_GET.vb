@@ -29,6 +29,7 @@ Namespace frmMASTER_GET
             Me.ClientSize = New Size(420, 460)
             Me.KeyPreview = True
             Me.StartPosition = FormStartPosition.CenterParent
+            dgvList.Name = "dgvList"
             dgvList.SetBounds(8, 8, 404, 396)
             dgvList.ReadOnly = True
             dgvList.AllowUserToAddRows = False

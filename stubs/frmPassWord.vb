@@ -12,6 +12,7 @@ Namespace frmPassWord
             Me.KeyPreview = True
             Me.StartPosition = FormStartPosition.CenterParent
             Dim lbl As New Label With {.Text = "パスワード (Enter 確定 / Esc 戻る)", .Bounds = New Rectangle(12, 10, 280, 20)}
+            txtPassWord.Name = "txtPassWord"
             txtPassWord.SetBounds(12, 40, 276, 24)
             Me.Controls.AddRange(New Control() {lbl, txtPassWord})
         End Sub

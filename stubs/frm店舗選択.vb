@@ -30,6 +30,7 @@ Namespace frm店舗選択
             Me.KeyPreview = True
             Me.StartPosition = FormStartPosition.CenterParent
             lblTitle.SetBounds(8, 8, 344, 28)
+            clbTenpo.Name = "clbTenpo"
             clbTenpo.SetBounds(8, 44, 344, 320)
             cmdExit.SetBounds(8, 374, 100, 36)
             cmdAll.SetBounds(144, 374, 100, 36)
