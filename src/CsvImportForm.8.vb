@@ -527,13 +527,12 @@ Partial Public Class CsvImportForm
 		End If
 
 		If Fnc実行処理_Main = True Then
-			' In auto-run there is no message box, and the form closes itself.
+			' In auto-run there is no message box; the form is closed by Shown after its last log line.
 			If gblnAutoRun = False Then
 				MsgBox("実行処理を終了しました。")
 				gobjCommDB.psbログ出力("実行処理を終了しました。")
 			Else
 				gobjCommDB.psbログ出力("実行処理を終了しました。")
-				Me.Close()
 			End If
 		Else
 			If gblnAutoRun = False Then
@@ -541,7 +540,6 @@ Partial Public Class CsvImportForm
 				gobjCommDB.psbログ出力("実行中にエラーが発生しました。")
 			Else
 				gobjCommDB.psbログ出力("実行中にエラーが発生しました。")
-				Me.Close()
 			End If
 		End If
 
@@ -592,7 +590,7 @@ Partial Public Class CsvImportForm
 
 			SubSITZM_Syori(intLine)
 
-		ElseIf intLine > 1 Then
+		ElseIf gintWriteLine > 0 Then
 			' A new slip starts when any of date, store, kind, supplier or slip number differs
 			' from the last row added.
 			If (gintData_SDATE = gintBack_SDATE) = False Or (gintData_TENPO = gintBack_TENPO) = False Or _

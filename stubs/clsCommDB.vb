@@ -217,6 +217,7 @@ Namespace clsCommDB
         ''' <summary>Writes (blnAppend False: starts) one line of mstrCSV_Write_File_Name.</summary>
         Public Function pfcCSV_Write_Item(ByVal strPGM As String, ByVal blnAppend As Boolean, ByVal strLine As String) As Boolean
             Try
+                Directory.CreateDirectory(Path.GetDirectoryName(mstrCSV_Write_File_Name))
                 Using sw As New StreamWriter(mstrCSV_Write_File_Name, blnAppend, System.Text.Encoding.Default)
                     If strLine.EndsWith(vbNewLine) Then sw.Write(strLine) Else sw.WriteLine(strLine)
                 End Using

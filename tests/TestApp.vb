@@ -49,8 +49,11 @@ Public Module TestApp
         For i As Integer = 0 To settings.Length - 1 Step 2
             doc.DocumentElement(settings(i)).InnerText = settings(i + 1)
         Next
-        doc.Save(Path.Combine(IniDir, "初期設定.xml"))
-        File.Delete(Path.Combine(IniDir, "MK0391_仕入CSV取込.xml"))
+        ' In-process the program's folder is the test host's; the built MK0391.exe beside the tests has its own.
+        For Each strIni As String In {IniDir, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "INI")}
+            doc.Save(Path.Combine(strIni, "初期設定.xml"))
+            File.Delete(Path.Combine(strIni, "MK0391_仕入CSV取込.xml"))
+        Next
         Messages.Clear()
         Answers.Clear()
     End Sub
