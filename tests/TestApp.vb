@@ -154,6 +154,18 @@ Public Module TestApp
         Release(frm, Keys.ShiftKey)
     End Sub
 
+    ''' <summary>Answers the next file dialog with strFile (Nothing: cancel).</summary>
+    Public Sub FileDialogAnswer(ByVal strFile As String)
+        Answer("DialogForm", Sub(frm)
+                                 If strFile Is Nothing Then
+                                     frm.Controls.OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick()
+                                 Else
+                                     frm.Controls.OfType(Of ComboBox).Where(Function(c) c.GetType Is GetType(ComboBox)).Last.Text = strFile
+                                     frm.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                                 End If
+                             End Sub)
+    End Sub
+
     Public Function Ctl(Of T As Control)(ByVal frm As Control, ByVal strName As String) As T
         Return CType(frm.Controls.Find(strName, True)(0), T)
     End Function

@@ -1,0 +1,33 @@
+Public Class SearchTests
+
+    <Fact>
+    Public Sub F11_SeveralFiles_ChooserTakesTheChosenFile()
+        NewSession()
+        Dim strB As String = WriteCsv(Path.Combine(DataDir("READ_FILE"), "b.csv"), ReadTests.HEAD, ReadTests.Line(1, 20261201, 1, 1, 4901234567894, 1, 100))
+        WriteCsv(Path.Combine(DataDir("READ_FILE"), "A.CSV"), ReadTests.HEAD)
+        Answer("FrmMK0391_選択", Sub(frm)
+                                   Dim dgv As DataGridView = Ctl(Of DataGridView)(frm, "dgvBody")
+                                   Assert.Equal({"A.CSV", "b.csv"}, dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("NM").Value)))
+                                   dgv.CurrentCell = dgv.Rows(1).Cells(0)
+                                   Press(frm, Keys.F12)
+                               End Sub)
+        Run(Sub(frm)
+                Press(frm, Keys.F11)
+                Assert.Equal(strB, Ctl(Of TextBox)(frm, "txtRead_File").Text)
+                Press(frm, Keys.F10)
+                Assert.Equal("1", Ctl(Of Label)(frm, "OkCountLabel").Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub F11_EmptyFolder_MessageAndReadFileUnchanged()
+        NewSession()
+        Directory.CreateDirectory(DataDir("READ_FILE"))
+        Run(Sub(frm)
+                Press(frm, Keys.F11)
+                Assert.Equal(Path.Combine(DataDir("READ_FILE"), "SIIRE.CSV"), Ctl(Of TextBox)(frm, "txtRead_File").Text)
+            End Sub)
+        Assert.Equal({"取込ファイルがありません。"}, Messages)
+    End Sub
+
+End Class
