@@ -86,7 +86,7 @@ Public Class FrmMK0391_変更
 
     '画面の内容を定義ファイルへ保存し、メイン画面に反映する
     Private Sub subSave()
-        Dim objData As Object = mXml画面定義
+        Dim objData As ValueType = mXml画面定義  ' ValueType: an Object variable would be copied on each call
         Dim objForm As New FrmMK0391_定義保存
         Dim Sw As StreamWriter
         Dim frmMain As CsvImportForm

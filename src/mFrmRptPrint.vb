@@ -6,14 +6,14 @@ Imports PdfSharp.Pdf
 
 ''' <summary>
 ''' Error list report (rows of gudtSITZM with mintERR &lt;&gt; 0, the columns of the error CSV).
-''' gintPrintType 1 shows it on screen, 2 prints it, 3 writes it as a PDF into
+''' gintPrintType 1 shows its pages on screen, 2 prints it, 3 writes it as a PDF into
 ''' gobjCommDB.mstrCSV_Write_File_Name. Drawn with System.Drawing.Printing.
 ''' </summary>
 Public Class mFrmRptPrint
     Inherits System.Windows.Forms.Form
 
     Private WithEvents mobjDoc As New PrintDocument
-    Private WithEvents ppcView As New PrintPreviewControl
+    Private WithEvents pnlView As New FlowLayoutPanel
     Private WithEvents cmdExit As New Button
     Private mintRows() As Integer
     Private mintPage As Integer
@@ -32,8 +32,12 @@ Public Class mFrmRptPrint
         cmdExit.Text = "F1" & vbCrLf & "戻る"
         cmdExit.Dock = DockStyle.Bottom
         cmdExit.Height = 40
-        ppcView.Dock = DockStyle.Fill
-        Me.Controls.Add(ppcView)
+        pnlView.Dock = DockStyle.Fill
+        pnlView.AutoScroll = True
+        pnlView.FlowDirection = FlowDirection.TopDown
+        pnlView.WrapContents = False
+        pnlView.BackColor = Color.Gray
+        Me.Controls.Add(pnlView)
         Me.Controls.Add(cmdExit)
         mobjDoc.DefaultPageSettings.Landscape = True
         mobjDoc.DefaultPageSettings.Margins = New Margins(40, 40, 40, 40)
@@ -52,8 +56,9 @@ Public Class mFrmRptPrint
     Private Sub mFrmRptPrint_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Select Case gintPrintType
             Case 1  '画面
-                ppcView.Zoom = 0.8
-                ppcView.Document = mobjDoc
+                For Each bmp As Bitmap In FncPage_Images()
+                    pnlView.Controls.Add(New PictureBox With {.Image = bmp, .Size = New Size(940, 665), .SizeMode = PictureBoxSizeMode.Zoom})
+                Next
             Case 2  '印刷
                 If gstrPrinterNm <> "" Then
                     mobjDoc.PrinterSettings.PrinterName = gstrPrinterNm
@@ -72,10 +77,6 @@ Public Class mFrmRptPrint
         Select Case e.KeyCode
             Case Keys.F1, Keys.Escape
                 Me.Close()
-            Case Keys.PageDown
-                ppcView.StartPage += 1
-            Case Keys.PageUp
-                ppcView.StartPage = Math.Max(ppcView.StartPage - 1, 0)
         End Select
     End Sub
 
@@ -144,24 +145,34 @@ Public Class mFrmRptPrint
         Return intPage + 1 < intPages
     End Function
 
-    ''' <summary>Each page drawn at 150 dpi and placed as an image on a PDF page.</summary>
-    Private Sub subPDF_Write(ByVal strFile As String)
+    ''' <summary>Every page drawn at 150 dpi on white.</summary>
+    Private Function FncPage_Images() As List(Of Bitmap)
         Const DPI As Integer = 150
         Dim rctArea As New Rectangle(40, 40, PAGE_W - 80, PAGE_H - 80)
-        Dim objPdf As New PdfDocument
-        Dim intPage As Integer = 0
+        Dim lstPage As New List(Of Bitmap)
         Dim blnMore As Boolean = True
 
-        objPdf.Info.Title = gHeaderTitle
         Do While blnMore
-            Using bmp As New Bitmap(PAGE_W * DPI \ 100, PAGE_H * DPI \ 100), ms As New MemoryStream
-                bmp.SetResolution(DPI, DPI)
-                Using g As Graphics = Graphics.FromImage(bmp)
-                    g.Clear(Color.White)
-                    g.ScaleTransform(DPI / 100.0F, DPI / 100.0F)
-                    g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
-                    blnMore = FncPage_Draw(g, intPage, rctArea)
-                End Using
+            Dim bmp As New Bitmap(PAGE_W * DPI \ 100, PAGE_H * DPI \ 100)
+            bmp.SetResolution(DPI, DPI)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                g.ScaleTransform(DPI / 100.0F, DPI / 100.0F)
+                g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+                blnMore = FncPage_Draw(g, lstPage.Count, rctArea)
+            End Using
+            lstPage.Add(bmp)
+        Loop
+        Return lstPage
+    End Function
+
+    ''' <summary>Each page placed as an image on a PDF page.</summary>
+    Private Sub subPDF_Write(ByVal strFile As String)
+        Dim objPdf As New PdfDocument
+
+        objPdf.Info.Title = gHeaderTitle
+        For Each bmp As Bitmap In FncPage_Images()
+            Using ms As New MemoryStream
                 bmp.Save(ms, ImageFormat.Png)
                 ms.Position = 0
                 Dim objPage As PdfPage = objPdf.AddPage()
@@ -171,8 +182,8 @@ Public Class mFrmRptPrint
                     xg.DrawImage(img, 0, 0, objPage.Width.Point, objPage.Height.Point)
                 End Using
             End Using
-            intPage += 1
-        Loop
+            bmp.Dispose()
+        Next
         objPdf.Save(strFile)
     End Sub
 

@@ -47,7 +47,7 @@ Public Class ReportTests
         ReadWithErrors(2)
         Answer("mFrmRptPrint", Sub(frm)
                                    Assert.Equal({2, 3}, Field(Of Integer())(frm, "mintRows"))
-                                   Assert.NotNull(Field(Of PrintPreviewControl)(frm, "_ppcView").Document)
+                                   Assert.Single(Field(Of FlowLayoutPanel)(frm, "_pnlView").Controls.OfType(Of PictureBox))
                                    Press(frm, Keys.F1)
                                End Sub)
         Run(Sub(frm)

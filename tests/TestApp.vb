@@ -72,6 +72,7 @@ Public Module TestApp
     Public Sub Run(ByVal script As Action(Of CsvImportForm))
         mException = Nothing
         Handled.Clear()
+        leftOver = Application.OpenForms.Cast(Of Form).ToList
         Dim t As New Thread(
             Sub()
                 Dim blnStarted As Boolean = False
@@ -81,7 +82,7 @@ Public Module TestApp
                 Dim idle As EventHandler =
                     Sub()
                         Dim frm As CsvImportForm = Application.OpenForms.OfType(Of CsvImportForm).FirstOrDefault
-                        If blnStarted OrElse frm Is Nothing OrElse Not frm.Visible OrElse Application.OpenForms.Count > 1 Then Return
+                        If blnStarted OrElse frm Is Nothing OrElse Not frm.Visible OrElse Application.OpenForms.Count > 1 + leftOver.Count Then Return
                         ' Not while a dialog's loop or the form's Shown is still running.
                         If New StackTrace().GetFrames().Any(Function(f) f.GetMethod.Name = "ShowDialog" OrElse f.GetMethod.Name = "OnShown") Then Return
                         blnStarted = True
@@ -109,7 +110,15 @@ Public Module TestApp
             End Sub)
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
-        If Not t.Join(120000) Then Throw New TimeoutException("program did not close; open: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.Name)) & "; messages: " & String.Join(",", Messages), mException)
+        If Not t.Join(60000) Then
+            Dim strOpen As String = String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.Name))
+            ' Closes what is left open so that later tests start clean.
+            For Each frm As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
+                frm.BeginInvoke(New MethodInvoker(AddressOf frm.Close))
+            Next
+            t.Join(10000)
+            Throw New TimeoutException("program did not close; open: " & strOpen & "; messages: " & String.Join(",", Messages), mException)
+        End If
         If mException IsNot Nothing Then Throw New Exception("program failed", mException)
     End Sub
 
@@ -117,10 +126,12 @@ Public Module TestApp
         mException = e.Exception
     End Sub
 
+    Private leftOver As New List(Of Form)
+
     Private Sub Dialog_Tick(ByVal sender As Object, ByVal e As EventArgs)
         Handled.RemoveWhere(Function(f) f.IsDisposed OrElse Not f.Visible)
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If TypeOf frm Is CsvImportForm OrElse Not frm.Visible OrElse Handled.Contains(frm) Then Continue For
+            If TypeOf frm Is CsvImportForm OrElse leftOver.Contains(frm) OrElse Not frm.Visible OrElse Handled.Contains(frm) Then Continue For
             Dim strType As String = frm.GetType.Name
             If strType = "MessageBoxForm" Then
                 Handled.Add(frm)
@@ -128,12 +139,17 @@ Public Module TestApp
                 frm.Close()
             ElseIf Answers.ContainsKey(strType) AndAlso Answers(strType).Count > 0 Then
                 Handled.Add(frm)
-                Try
-                    Answers(strType).Dequeue()(frm)
-                Catch ex As Exception
-                    mException = ex
-                    frm.Close()
-                End Try
+                Dim answerAction As Action(Of Form) = Answers(strType).Dequeue()
+                ' Posted, so that a dialog the answer opens is answered by a later tick.
+                frm.BeginInvoke(New MethodInvoker(
+                    Sub()
+                        Try
+                            answerAction(frm)
+                        Catch ex As Exception
+                            mException = ex
+                            frm.Close()
+                        End Try
+                    End Sub))
             End If
         Next
     End Sub
