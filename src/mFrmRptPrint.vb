@@ -57,7 +57,7 @@ Public Class mFrmRptPrint
         Select Case gintPrintType
             Case 1  '画面
                 For Each bmp As Bitmap In FncPage_Images()
-                    pnlView.Controls.Add(New PictureBox With {.Image = bmp, .Size = New Size(940, 665), .SizeMode = PictureBoxSizeMode.Zoom})
+                    pnlView.Controls.Add(New PictureBox With {.Image = bmp, .Size = New Size(940, 665), .SizeMode = PictureBoxSizeMode.StretchImage})
                 Next
             Case 2  '印刷
                 If gstrPrinterNm <> "" Then

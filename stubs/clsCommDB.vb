@@ -218,7 +218,10 @@ Namespace clsCommDB
         Public Function pfcCSV_Write_Item(ByVal strPGM As String, ByVal blnAppend As Boolean, ByVal strLine As String) As Boolean
             Try
                 Directory.CreateDirectory(Path.GetDirectoryName(mstrCSV_Write_File_Name))
-                Using sw As New StreamWriter(mstrCSV_Write_File_Name, blnAppend, System.Text.Encoding.Default)
+                ' The system encoding, without the byte order mark Mono's UTF-8 default would add.
+                Dim enc As System.Text.Encoding = System.Text.Encoding.Default
+                If enc.CodePage = 65001 Then enc = New System.Text.UTF8Encoding(False)
+                Using sw As New StreamWriter(mstrCSV_Write_File_Name, blnAppend, enc)
                     If strLine.EndsWith(vbNewLine) Then sw.Write(strLine) Else sw.WriteLine(strLine)
                 End Using
                 Return True
