@@ -170,15 +170,11 @@ Public Module TestApp
         Release(frm, Keys.ShiftKey)
     End Sub
 
-    ''' <summary>Answers the next file dialog with strFile (Nothing: cancel).</summary>
+    ''' <summary>Answers the next file dialog with strFile.</summary>
     Public Sub FileDialogAnswer(ByVal strFile As String)
         Answer("DialogForm", Sub(frm)
-                                 If strFile Is Nothing Then
-                                     frm.Controls.OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick()
-                                 Else
-                                     frm.Controls.OfType(Of ComboBox).Where(Function(c) c.GetType Is GetType(ComboBox)).Last.Text = strFile
-                                     frm.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-                                 End If
+                                 frm.Controls.OfType(Of ComboBox).Where(Function(c) c.GetType Is GetType(ComboBox)).Last.Text = strFile
+                                 frm.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
                              End Sub)
     End Sub
 
