@@ -17,6 +17,8 @@ Public Module TestApp
     Private ReadOnly Answers As New Dictionary(Of String, Queue(Of Action(Of Form)))
     Private ReadOnly Handled As New HashSet(Of Form)
     Private mException As Exception
+    ''' <summary>Forms still open from an earlier run, left out of this one.</summary>
+    Private leftOver As New List(Of Form)
 
     Private Function FindRoot() As String
         Dim strDir As String = AppDomain.CurrentDomain.BaseDirectory
@@ -125,8 +127,6 @@ Public Module TestApp
     Private Sub App_ThreadException(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
         mException = e.Exception
     End Sub
-
-    Private leftOver As New List(Of Form)
 
     Private Sub Dialog_Tick(ByVal sender As Object, ByVal e As EventArgs)
         Handled.RemoveWhere(Function(f) f.IsDisposed OrElse Not f.Visible)
