@@ -316,6 +316,7 @@ Partial Public Class CsvImportForm
 
             '読込処理
             blnGO = FncCSV読込処理_GO()
+            blnOK = blnGO
 
             OkCountLabel.Text = Format(gintOK_Co, "#0")
             lblOKNG_Co.Text = Format(gintOKNG_Co, "#0")

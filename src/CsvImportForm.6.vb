@@ -189,11 +189,9 @@ Partial Public Class CsvImportForm
                 End If
                 intUKIN_Flag = 1
             ElseIf intUKINS_Flag = 1 Then
-                If gobjSiire.mudtSIIRE(0).mintSOUGAKU = 0 Then
-                    gudtSITZM(intline).mdecUKIN = _
-                             FncTAX_Comp(gudtSITZM(intline).mdecUKINS, False, gudtSITZM(intline).mintBUMON, _
-                                                  gudtSITZM(intline).mintTAXKUBN, gudtSITZM(intline).mintSDATE)
-                End If
+                gudtSITZM(intline).mdecUKIN = _
+                         FncTAX_Comp(gudtSITZM(intline).mdecUKINS, False, gudtSITZM(intline).mintBUMON, _
+                                              gudtSITZM(intline).mintTAXKUBN, gudtSITZM(intline).mintSDATE)
                 intUKIN_Flag = 1
             End If
         End If

@@ -273,10 +273,9 @@ Partial Public Class CsvImportForm
                 End If
             End If
         End If
-        ' This runs for every slot, including 201 to 203. So a flagged file-link definition also
-        ' raises gintMax_SITZMcolam. For example, flagged slots at columns 3, 7 and 12 leave the
-        ' maximum at 12.
-        If gudt項目Data(i).intFlag > 0 Then
+        ' Only slots below 100 raise gintMax_SITZMcolam. For example, flagged slots at columns 3, 7
+        ' and 12 leave the maximum at 12.
+        If intI < 100 AndAlso gudt項目Data(i).intFlag > 0 Then
             If gudt項目Data(i).intColam > gintMax_SITZMcolam Then
                 gintMax_SITZMcolam = gudt項目Data(i).intColam
             End If
@@ -677,14 +676,11 @@ Partial Public Class CsvImportForm
             .mudtBUMON(0).mintKAISYA = gintIni会社                                                          'Key
             .mudtBUMON(0).mintCD = intBUMON
             If .fnc部門_get() Then                                                              '部門マスタデータ取得(SQL)
-                ' Both branches set the department's purchase tax class. So whenever the
-                ' department is found, the row's tax class is replaced, whether or not it held 9.
-                ' If the department is not found, the row keeps its value.
+                ' Only a tax class of 9 (no value) is replaced by the department's purchase tax
+                ' class. Otherwise, or if the department is not found, the row keeps its value.
                 If gudtSITZM(intline).mintTAXKUBN = 9 Then                                  '値無の場合
                     gudtSITZM(intline).mintTAXKUBN = .mudtBUMON(0).mintSIRTAX                                      'データセット
 
-                Else
-                    gudtSITZM(intline).mintTAXKUBN = .mudtBUMON(0).mintSIRTAX                                      'データセット
                 End If
             End If
 

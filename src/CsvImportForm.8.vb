@@ -505,7 +505,7 @@ Partial Public Class CsvImportForm
 
 		'最終更新
 
-		If gintWriteLine > 0 Then
+		If Fnc実行処理_Main = True AndAlso gintWriteLine > 0 Then
 			Fnc実行処理_Main = FncSITZ_Write()
 			Call SubData_New()
 		End If

@@ -127,7 +127,7 @@ Public Class FrmMK0391_選択
     End Sub
 
     Private Sub dgvBody_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBody.CellContentClick
-        If e.ColumnIndex = 0 Then
+        If e.ColumnIndex = 1 Then
             Me.mblnOutFlag = True
             Me.mstrOutFileName = dgvBody.CurrentRow.Cells("NM").Value.ToString
             Me.Close()

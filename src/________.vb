@@ -119,6 +119,7 @@ Public Class FrmMK0391_定義保存
 
         Dim rtnBlnFlg As Boolean = False
 
+        If Me.txtSaveFileName.Text.Trim() = "" Then Return False
         Me.mstrOutFileName = IO.Path.Combine(gstrIniCSV_WRITE_PATH, Me.txtSaveFileName.Text)
         ' The extension check ignores case: "abc" becomes "abc.xml", "abc.XML" is kept, and
         ' "abc.txt" becomes "abc.txt.xml".

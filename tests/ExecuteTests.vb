@@ -38,6 +38,20 @@ Public Class ExecuteTests
     End Sub
 
     <Fact>
+    Public Sub F12_FailedSlipStopsTheRunAndKeepsTheSource()
+        NewSession()
+        TwoSlipsAndABadLine()
+        Scalar("ALTER TABLE sitzt ADD CHECK (denp <> 5001)")
+        Run(Sub(frm)
+                Press(frm, Keys.F10)
+                Press(frm, Keys.F12)
+            End Sub)
+        Assert.Equal({"実行中にエラーが発生しました。"}, Messages)
+        Assert.Equal(0L, Scalar("SELECT count(*) FROM sitzt"))
+        Assert.True(File.Exists(ReadTests.ReadFile()))
+    End Sub
+
+    <Fact>
     Public Sub AutoRun_ReadsExecutesLogsAndCloses()
         NewSession()
         TwoSlipsAndABadLine()

@@ -84,13 +84,27 @@ Public Class ReadTests
     <Fact>
     Public Sub F10_TaxIncludedPriceGivesTaxExcluded()
         NewSession()
+        ' The supplier enters tax-included prices; the sale price is given tax-included only.
+        Scalar("UPDATE siire SET sougaku = 1 WHERE cd = 100")
         EditDefinition("Xml原価", "Dummy,原価税抜,0000,000,00000,001,0000,0010,0,",
                        "Xml原価S", "Dummy,原価税込,0001,012,00000,001,0000,0010,0,",
-                       "Xml原価合計", "Dummy,原価合計税抜,0000,000,00000,001,0000,0009,0,")
+                       "Xml原価合計", "Dummy,原価合計税抜,0000,000,00000,001,0000,0009,0,",
+                       "Xml売価", "Dummy,売価税抜,0000,000,00000,001,0000,0010,0,",
+                       "Xml売価S", "Dummy,売価税込,0001,011,00000,001,0000,0010,0,")
         WriteCsv(ReadFile(), HEAD, Line(1, 20261201, 1, 1, 4901234567894, 2, 110), Line(1, 20190101, 2, 1, 4901234567894, 1, 100))
         Run(Sub(frm) Press(frm, Keys.F10))
         Assert.Equal({100D, 92.59D}, {gudtSITZM(1).mdecDKIN, gudtSITZM(2).mdecDKIN})
         Assert.Equal(220D, gudtSITZM(1).mdecDKEIS)
+        Assert.Equal({136.36D, 138.89D}, {gudtSITZM(1).mdecUKIN, gudtSITZM(2).mdecUKIN})
+    End Sub
+
+    <Fact>
+    Public Sub F10_FileLinkColumnDoesNotWidenTheLine()
+        NewSession()
+        EditDefinition("Xml正常ファイル", "c:\Mate\READ_OK_FILE,OK_仕入File,0030,020,00000,000,0000,0000,0000,")
+        WriteCsv(ReadFile(), HEAD, Line(1, 20261201, 1, 1, 4901234567894, 1, 100))
+        Run(Sub(frm) Press(frm, Keys.F10))
+        Assert.Equal(0, gudtSITZM(1).mintERR)
     End Sub
 
     <Fact>
