@@ -17,7 +17,7 @@ Partial Public Class CsvImportForm
     '----------------------------------------------------------------------
     Private Sub ExportCsv()
 
-        Dim bytstatus As Integer
+        Dim intStatus As Integer
         Dim strFileName As String
 
         With gobjCommDB
@@ -43,10 +43,10 @@ Partial Public Class CsvImportForm
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
         strFileName = gobjCommDB.mstrCSV_Write_File_Name
-        bytstatus = gobjCommDB.mintCSV_Write_Status
+        intStatus = gobjCommDB.mintCSV_Write_Status
 
         'Status(0:成功、１：エラー、２．キャンセル、3:中断)
-        If bytstatus = 0 Then
+        If intStatus = 0 Then
 
             ' Header and rows are written only for status 0. A failure in either stops the export
             ' without the completion message.
@@ -66,7 +66,7 @@ Partial Public Class CsvImportForm
 
                 End If
             End If
-        ElseIf bytstatus = 1 Then
+        ElseIf intStatus = 1 Then
 
             With gobjCommDB
                 If .FncGET_MSG(21, 21) = True Then
@@ -74,7 +74,7 @@ Partial Public Class CsvImportForm
                 End If
             End With
             CntFP.cntsubFP_Disp(5)
-        ElseIf bytstatus = 2 Then
+        ElseIf intStatus = 2 Then
             With gobjCommDB
                 If .FncGET_MSG(23, 23) = True Then
                     CntFP.mcntFPstrMsg = .mstrMsg_1
@@ -499,8 +499,8 @@ Partial Public Class CsvImportForm
         ' A short line is marked unprocessed with its field count, e.g. "全体長(5)" for five fields,
         ' and none of its columns are checked.
         If strTmp.Length < gintMax_SITZMcolam Then
-            Call FncFncCSV_Data_Set(intLine, 92, "9")
-            Call FncFncCSV_Data_Set(intLine, 91, "全体長(" & strTmp.Length & ")")
+            Call FncCSV_Data_Set(intLine, 92, "9")
+            Call FncCSV_Data_Set(intLine, 91, "全体長(" & strTmp.Length & ")")
             blnOK = False
         Else
             '仕入先固定
@@ -532,8 +532,8 @@ Partial Public Class CsvImportForm
 
                 If FncGyo_Check_Main(.mintSIIRE, .mintDENP, .mintGYO) = True Then
                 Else
-                    FncFncCSV_Data_Set(intLine, 92, "9")
-                    FncFncCSV_Data_Set(intLine, 91, Format(gudtSITZM(intLine).mintSIIRE, "0") & _
+                    FncCSV_Data_Set(intLine, 92, "9")
+                    FncCSV_Data_Set(intLine, 91, Format(gudtSITZM(intLine).mintSIIRE, "0") & _
                                                     ":[" & Format(gudtSITZM(intLine).mintDENP, "0") & _
                                                     "-" & Format(gudtSITZM(intLine).mintGYO, "0") & "](GYO)")
                 End If
@@ -621,20 +621,20 @@ Partial Public Class CsvImportForm
         If FncNumeric_check(strData, intNumeric) = True Then
             If FncZero_check(strData, intZero, intNumeric) = True Then
                 If FncByte_check(strData, intByte, intNumeric) = True Then
-                    FncFncCSV_Data_Set(intLine, intXml, strData)
+                    FncCSV_Data_Set(intLine, intXml, strData)
                 Else
-                    Call FncFncCSV_Data_Set(intLine, 90, "1")
-                    Call FncFncCSV_Data_Set(intLine, 91, strName & "(B)")
+                    Call FncCSV_Data_Set(intLine, 90, "1")
+                    Call FncCSV_Data_Set(intLine, 91, strName & "(B)")
 
                 End If
             Else
-                Call FncFncCSV_Data_Set(intLine, 90, "1")
-                Call FncFncCSV_Data_Set(intLine, 91, strName & "(Z)")
+                Call FncCSV_Data_Set(intLine, 90, "1")
+                Call FncCSV_Data_Set(intLine, 91, strName & "(Z)")
 
             End If
         Else
-            Call FncFncCSV_Data_Set(intLine, 90, "1")
-            Call FncFncCSV_Data_Set(intLine, 91, strName & "(N)")
+            Call FncCSV_Data_Set(intLine, 90, "1")
+            Call FncCSV_Data_Set(intLine, 91, strName & "(N)")
 
         End If
 

@@ -337,8 +337,8 @@ Partial Public Class CsvImportForm
                 End With
                 Call CntFP.cntsubFP_Disp(5)          'F情報表示
 
-                fn_return = subPDFFile_Out()
-                ' The PDF dialog opens only when subPDFFile_Out returns 0.
+                fn_return = FncPDFFile_Out()
+                ' The PDF dialog opens only when FncPDFFile_Out returns 0.
                 If fn_return <> 0 Then
                 Else
                     gintPrintType = 3
@@ -521,12 +521,12 @@ Partial Public Class CsvImportForm
 
         Dim intCol As Integer
         Dim intRtn As Integer
-        Dim Temp As frmMASTER_GET.mfrmMASTER_GET
+        Dim objMASTER_GET As frmMASTER_GET.mfrmMASTER_GET
 
         intCol = gudt項目Data(intTag).intColam
-        Temp = New frmMASTER_GET.mfrmMASTER_GET
+        objMASTER_GET = New frmMASTER_GET.mfrmMASTER_GET
 
-        With Temp
+        With objMASTER_GET
             .mobjCmn = gobjCommDB
             .mcnnMate = gobjCommDB.mcnnMate
             .mblnInCond1_Flag = False   '検索その1
@@ -578,7 +578,7 @@ Partial Public Class CsvImportForm
                     Call subFkey_Function()
                 End If
             End If
-            Temp = Nothing
+            objMASTER_GET = Nothing
         End With
 
     End Sub

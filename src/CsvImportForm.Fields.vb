@@ -13,7 +13,7 @@ Partial Public Class CsvImportForm
 	'   開始日：2006/11/02
 	'   備考　：
 	'=====================================================================================
-	Private Function FncFncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
+	Private Function FncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
 
 		' This is never set to False, so the function always returns True. Errors are recorded
 		' only on the row, in mintERR and mstrErr.

@@ -311,7 +311,7 @@ Partial Public Class CsvImportForm
     Private Function FncFile_Check() As Boolean
         Dim sr As StreamReader
         Dim strBuffer As String
-        Dim No As Integer
+        Dim intLineCount As Integer
 
 
         FncFile_Check = True
@@ -325,18 +325,18 @@ Partial Public Class CsvImportForm
                 Fs_READ.Close()
                 sr = New StreamReader(gstrReadFile, System.Text.Encoding.Default)
 
-                No = 0
+                intLineCount = 0
                 ' Counts physical lines, then subtracts one header line per set flag. For example,
                 ' 102 lines with both gint1LineFlag and gint2LineFlag set shows 100 rows.
                 While sr.Peek() <> -1
-                    No = No + 1
+                    intLineCount = intLineCount + 1
                     strBuffer = sr.ReadLine()
                 End While
                 If gint1LineFlag > 0 Then
-                    No = No - 1
+                    intLineCount = intLineCount - 1
                 End If
                 If gint2LineFlag > 0 Then
-                    No = No - 1
+                    intLineCount = intLineCount - 1
                 End If
                 sr.Close()
 
@@ -344,7 +344,7 @@ Partial Public Class CsvImportForm
                 ' import. Fs_READ and its lock flag are left for the caller to release.
                 Fs_READ = File.Open(gstrReadFile, FileMode.Open, FileAccess.ReadWrite)
                 gblnRead_File_Lock = True
-                lblRead_Co.Text = Format(No, "#,##0")
+                lblRead_Co.Text = Format(intLineCount, "#,##0")
                 lblRead_Co.Refresh()
             Catch ex As Exception
                 If gblnAutoRun = False Then
@@ -464,7 +464,7 @@ Partial Public Class CsvImportForm
     ''' defaults. serializer and Shift_JIS must be set before this runs.
     ''' </summary>
     Private Sub subXml_画面定義_Read()
-        Dim str As String
+        Dim strDir As String
         Dim i As Integer
         Dim Sr As StreamReader
 
@@ -483,7 +483,7 @@ Partial Public Class CsvImportForm
                 mXml画面定義 = serializer.Deserialize(Sr)
                 Sr.Close()
                 Call subXml_to_項目Data()
-                str = ""
+                strDir = ""
                 ' Entries 201 to 203 hold directory paths that are created if absent. With
                 ' gintSYS_TYPE 1, only the last segment of each configured path is kept and placed
                 ' under the ini write path; for example, a\b\IN becomes IN under
@@ -491,17 +491,17 @@ Partial Public Class CsvImportForm
                 For i = 201 To 203
                     If gobjCommDB.gintSYS_TYPE = 1 Then
                         If gintIniCSV_WRITE_Last = 1 Then
-                            str = Path.Combine(gstrIniCSV_WRITE_PATHLast, _
+                            strDir = Path.Combine(gstrIniCSV_WRITE_PATHLast, _
                                                     Path.GetFileName(gudt項目Data(i).strDummy))
                         Else
-                            str = Path.Combine(gstrIniCSV_WRITE_PATH, _
+                            strDir = Path.Combine(gstrIniCSV_WRITE_PATH, _
                                                     Path.GetFileName(gudt項目Data(i).strDummy))
                         End If
                     Else
-                        str = gudt項目Data(i).strDummy
+                        strDir = gudt項目Data(i).strDummy
                     End If
-                    If System.IO.Directory.Exists(str) = False Then
-                        System.IO.Directory.CreateDirectory(str)
+                    If System.IO.Directory.Exists(strDir) = False Then
+                        System.IO.Directory.CreateDirectory(strDir)
                     End If
                 Next
 

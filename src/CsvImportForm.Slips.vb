@@ -272,7 +272,7 @@ Partial Public Class CsvImportForm
 
     End Sub
 
-    Private Function subPDFFile_Out() As Integer
+    Private Function FncPDFFile_Out() As Integer
 
         Dim intRtn As Integer
         Dim strOutFile As String
