@@ -18,7 +18,6 @@ Partial Public Class CsvImportForm
     Private Sub ExportCsv()
 
         Dim intStatus As Integer
-        Dim strFileName As String
 
         With gobjCommDB
             If .FncGET_MSG(26, 26) = True Then
@@ -42,7 +41,6 @@ Partial Public Class CsvImportForm
 
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
         intStatus = gobjCommDB.mintCSV_Write_Status
 
         'Status(0:成功、１：エラー、２．キャンセル、3:中断)
@@ -286,7 +284,6 @@ Partial Public Class CsvImportForm
     Private Function FncCSV読込処理() As Boolean
 
         Dim blnOK As Boolean
-        Dim blnGO As Boolean
 
         blnOK = True
 
@@ -315,8 +312,7 @@ Partial Public Class CsvImportForm
             Call Fs_READ.Close()
 
             '読込処理
-            blnGO = FncCSV読込処理_GO()
-            blnOK = blnGO
+            blnOK = FncCSV読込処理_GO()
 
             OkCountLabel.Text = Format(gintOK_Co, "#0")
             lblOKNG_Co.Text = Format(gintOKNG_Co, "#0")

@@ -280,7 +280,6 @@ Partial Public Class CsvImportForm
     End Sub
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
         Dim objFORM As mFrmRptPrint
-        Dim fn_return As Integer
 
         Select Case e
 
@@ -337,9 +336,8 @@ Partial Public Class CsvImportForm
                 End With
                 Call CntFP.cntsubFP_Disp(5)          'F情報表示
 
-                fn_return = FncPDFFile_Out()
                 ' The PDF dialog opens only when FncPDFFile_Out returns 0.
-                If fn_return <> 0 Then
+                If FncPDFFile_Out() <> 0 Then
                 Else
                     gintPrintType = 3
                     objFORM.ShowDialog()
@@ -520,7 +518,6 @@ Partial Public Class CsvImportForm
     Private Sub subHome_Key_Down(ByVal intTag As Integer)
 
         Dim intCol As Integer
-        Dim intRtn As Integer
         Dim objMASTER_GET As frmMASTER_GET.mfrmMASTER_GET
 
         intCol = gudt項目Data(intTag).intColam
@@ -546,7 +543,6 @@ Partial Public Class CsvImportForm
             ' just before the check with password.
             mblnChk_Cancel = True
 
-            intRtn = .mintInMaster
             If .mblnInCond1_Flag = True Then
 
                 .Height = 500

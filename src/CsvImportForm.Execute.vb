@@ -21,65 +21,62 @@ Partial Public Class CsvImportForm
 	'************************************************************************************************
 
 	Private Sub subSyohn_Data_Set(ByVal intline As Integer)
-		Dim intLine_Count As Integer
-
-		intLine_Count = intline
 
 		'仕入先Ｃ
 		If gintKoteiSiire = 0 Then
 			' A field whose flag is 0 is filled from product record 0, so the product must already
 			' be loaded into gobjSyohn.
 			If gudt項目Data(6).intFlag = 0 Then
-				gudtSITZM(intLine_Count).mintSIIRE = gobjSyohn.mudtSYOHN(0).mintSIIRE
+				gudtSITZM(intline).mintSIIRE = gobjSyohn.mudtSYOHN(0).mintSIIRE
 			End If
 		End If
 
 		'担当者Ｃ
 		If gudt項目Data(12).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mlngTANTO = gobjSyohn.mudtSYOHN(0).mlngTANTO
+			gudtSITZM(intline).mlngTANTO = gobjSyohn.mudtSYOHN(0).mlngTANTO
 		End If
 
 		'メーカーＣ
 		If gudt項目Data(13).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mintMaker = gobjSyohn.mudtSYOHN(0).mintMAKER
+			gudtSITZM(intline).mintMaker = gobjSyohn.mudtSYOHN(0).mintMAKER
 		End If
 
 		'部門Ｃ
 		If gudt項目Data(14).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mintBUMON = gobjSyohn.mudtSYOHN(0).mintBUMON
+			gudtSITZM(intline).mintBUMON = gobjSyohn.mudtSYOHN(0).mintBUMON
 		End If
 
 		'板区分
 		If gudt項目Data(18).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mintITAK = gobjSyohn.mudtSYOHN(0).mintITAK
+			gudtSITZM(intline).mintITAK = gobjSyohn.mudtSYOHN(0).mintITAK
 		End If
 		'品番
 		If gudt項目Data(41).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mstrHINBAN = gobjSyohn.mudtSYOHN(0).mstrHINBAN
+			gudtSITZM(intline).mstrHINBAN = gobjSyohn.mudtSYOHN(0).mstrHINBAN
 		End If
 		'色Ｎｏ
 		If gudt項目Data(42).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mintCOLONO = gobjSyohn.mudtSYOHN(0).mintCOLONO
+			gudtSITZM(intline).mintCOLONO = gobjSyohn.mudtSYOHN(0).mintCOLONO
 		End If
 		'サイズＮｏ
 		If gudt項目Data(43).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mintSIZENO = gobjSyohn.mudtSYOHN(0).mintSIZENO
+			gudtSITZM(intline).mintSIZENO = gobjSyohn.mudtSYOHN(0).mintSIZENO
 		End If
 		'季節
 		If gudt項目Data(44).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mintKISETU = gobjSyohn.mudtSYOHN(0).mintKISETU
+			gudtSITZM(intline).mintKISETU = gobjSyohn.mudtSYOHN(0).mintKISETU
 		End If
 		'色
 		If gudt項目Data(55).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mstrCOLOR = gobjSyohn.mudtSYOHN(0).mstrCOLOR
+			gudtSITZM(intline).mstrCOLOR = gobjSyohn.mudtSYOHN(0).mstrCOLOR
 		End If
 		'サイズＮ
 		If gudt項目Data(56).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mstrSSIZE = gobjSyohn.mudtSYOHN(0).mstrSSIZE
+			gudtSITZM(intline).mstrSSIZE = gobjSyohn.mudtSYOHN(0).mstrSSIZE
 		End If
 		'税込区分
 		If gudt項目Data(57).intFlag = 0 Then
-			gudtSITZM(intLine_Count).mintTAXKUBN = gobjSyohn.mudtSYOHN(0).mintSIRTAX
+			gudtSITZM(intline).mintTAXKUBN = gobjSyohn.mudtSYOHN(0).mintSIRTAX
 		End If
 
 	End Sub
@@ -329,9 +326,9 @@ Partial Public Class CsvImportForm
 			' Both header flags set means two header lines. Starting at -2 makes the first two
 			' lines read land on -1 and 0, which are skipped, so the first data line is 1. This
 			' must match the numbering used for gudtSITZM.
-			intLine = (-2) '1.2行モード
+			intLine = -2 '1.2行モード
 		ElseIf gint1LineFlag > 0 Or gint2LineFlag > 0 Then
-			intLine = (-1) '1行or2行モード
+			intLine = -1 '1行or2行モード
 		End If
 
 		'Readデータのボデーのみ書込
@@ -558,19 +555,15 @@ Partial Public Class CsvImportForm
 
 		FncWrite_Item_main = True
 
-		Dim intLine_Count As Integer
-
-		intLine_Count = intLine
-
-		gintGYO = gudtSITZM(intLine_Count).mintGYO
-		gintData_SDATE = gudtSITZM(intLine_Count).mintSDATE
-		gintData_TENPO = gudtSITZM(intLine_Count).mintTENPO
-		gintData_KUBN = gudtSITZM(intLine_Count).mintKUBN
-		gintData_SIIRE = gudtSITZM(intLine_Count).mintSIIRE
-		gintData_DENP = gudtSITZM(intLine_Count).mintDENP
+		gintGYO = gudtSITZM(intLine).mintGYO
+		gintData_SDATE = gudtSITZM(intLine).mintSDATE
+		gintData_TENPO = gudtSITZM(intLine).mintTENPO
+		gintData_KUBN = gudtSITZM(intLine).mintKUBN
+		gintData_SIIRE = gudtSITZM(intLine).mintSIIRE
+		gintData_DENP = gudtSITZM(intLine).mintDENP
 
 		'行内容が999の場合は、金額等の計算を行わずにヘッダーにおとす
-		If gudtSITZM(intLine_Count).mintGYO = 999 Then
+		If gudtSITZM(intLine).mintGYO = 999 Then
 
 			SubSITZM_Syori(intLine)
 			Call subSITZT_Set(intLine)     '最終更新データ設定
@@ -593,8 +586,8 @@ Partial Public Class CsvImportForm
 		ElseIf gintWriteLine > 0 Then
 			' A new slip starts when any of date, store, kind, supplier or slip number differs
 			' from the last row added.
-			If (gintData_SDATE = gintBack_SDATE) = False Or (gintData_TENPO = gintBack_TENPO) = False Or _
-			(gintData_KUBN = gintBack_KUBN) = False Or (gintData_SIIRE = gintBack_SIIRE) = False Or (gintData_DENP = gintBack_DENP) = False Then
+			If gintData_SDATE <> gintBack_SDATE Or gintData_TENPO <> gintBack_TENPO Or _
+			gintData_KUBN <> gintBack_KUBN Or gintData_SIIRE <> gintBack_SIIRE Or gintData_DENP <> gintBack_DENP Then
 
 				Call subSITZT_Set(intLine)     '最終更新データ設定
 

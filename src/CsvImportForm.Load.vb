@@ -123,8 +123,6 @@ Partial Public Class CsvImportForm
                 ' A stored slip line count of 0 is treated as 100 lines.
                 If gintSIDENGYO = 0 Then
                     gintSIDENGYO = 100
-                Else
-                    gintSIDENGYO = gintSIDENGYO
                 End If
 
             End If

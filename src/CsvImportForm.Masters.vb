@@ -246,38 +246,28 @@ Partial Public Class CsvImportForm
     ''' </summary>
     Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
 
-        Dim i As Integer
-        i = intI
-
-        gudt項目Data(i).strDummy = strData(0)
-        gudt項目Data(i).strName = strData(1)
-        gudt項目Data(i).intFlag = strData(2)
-        gudt項目Data(i).intColam = strData(3)
-        gudt項目Data(i).intCheck = strData(4)
-        gudt項目Data(i).intNumeric = strData(5)
-        gudt項目Data(i).intZero = strData(6)
-        gudt項目Data(i).intByte = strData(7)
-        gudt項目Data(i).intNull = strData(8)
+        gudt項目Data(intI).strDummy = strData(0)
+        gudt項目Data(intI).strName = strData(1)
+        gudt項目Data(intI).intFlag = strData(2)
+        gudt項目Data(intI).intColam = strData(3)
+        gudt項目Data(intI).intCheck = strData(4)
+        gudt項目Data(intI).intNumeric = strData(5)
+        gudt項目Data(intI).intZero = strData(6)
+        gudt項目Data(intI).intByte = strData(7)
+        gudt項目Data(intI).intNull = strData(8)
 
         '項目個数設定
         If intI < 100 Then
-            If gudt項目Data(i).intFlag > 0 Then
-                If gudt項目Data(i).intColam > gintMax_SITZMcolam Then
-                    gintMax_SITZMcolam = gudt項目Data(i).intColam
+            If gudt項目Data(intI).intFlag > 0 Then
+                If gudt項目Data(intI).intColam > gintMax_SITZMcolam Then
+                    gintMax_SITZMcolam = gudt項目Data(intI).intColam
                 End If
             End If
         ElseIf intI < 200 Then
-            If gudt項目Data(i).intFlag > 0 Then
-                If gudt項目Data(i).intColam > gintMax_SITZTcolam Then
-                    gintMax_SITZTcolam = gudt項目Data(i).intColam
+            If gudt項目Data(intI).intFlag > 0 Then
+                If gudt項目Data(intI).intColam > gintMax_SITZTcolam Then
+                    gintMax_SITZTcolam = gudt項目Data(intI).intColam
                 End If
-            End If
-        End If
-        ' Only slots below 100 raise gintMax_SITZMcolam. For example, flagged slots at columns 3, 7
-        ' and 12 leave the maximum at 12.
-        If intI < 100 AndAlso gudt項目Data(i).intFlag > 0 Then
-            If gudt項目Data(i).intColam > gintMax_SITZMcolam Then
-                gintMax_SITZMcolam = gudt項目Data(i).intColam
             End If
         End If
 
@@ -308,39 +298,36 @@ Partial Public Class CsvImportForm
 
     Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
 
-        Dim i As Integer
-        i = intI
-
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm1 = strData(1)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm2 = strData(2)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm3 = strData(3)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm4 = strData(4)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm5 = strData(5)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm6 = strData(6)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm7 = strData(7)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm8 = strData(8)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm9 = strData(9)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm10 = strData(10)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm11 = strData(11)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm12 = strData(12)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm13 = strData(13)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm14 = strData(14)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm15 = strData(15)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm16 = strData(16)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm17 = strData(17)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm18 = strData(18)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm19 = strData(19)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm20 = strData(20)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm21 = strData(21)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm22 = strData(22)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm23 = strData(23)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm24 = strData(24)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm25 = strData(25)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm26 = strData(26)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm27 = strData(27)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm28 = strData(28)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm29 = strData(29)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm30 = strData(30)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm1 = strData(1)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm2 = strData(2)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm3 = strData(3)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm4 = strData(4)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm5 = strData(5)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm6 = strData(6)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm7 = strData(7)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm8 = strData(8)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm9 = strData(9)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm10 = strData(10)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm11 = strData(11)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm12 = strData(12)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm13 = strData(13)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm14 = strData(14)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm15 = strData(15)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm16 = strData(16)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm17 = strData(17)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm18 = strData(18)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm19 = strData(19)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm20 = strData(20)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm21 = strData(21)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm22 = strData(22)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm23 = strData(23)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm24 = strData(24)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm25 = strData(25)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm26 = strData(26)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm27 = strData(27)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm28 = strData(28)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm29 = strData(29)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm30 = strData(30)
 
 
     End Sub

@@ -310,7 +310,6 @@ Partial Public Class CsvImportForm
     ''' </summary>
     Private Function FncFile_Check() As Boolean
         Dim sr As StreamReader
-        Dim strBuffer As String
         Dim intLineCount As Integer
 
 
@@ -330,7 +329,7 @@ Partial Public Class CsvImportForm
                 ' 102 lines with both gint1LineFlag and gint2LineFlag set shows 100 rows.
                 While sr.Peek() <> -1
                     intLineCount = intLineCount + 1
-                    strBuffer = sr.ReadLine()
+                    sr.ReadLine()
                 End While
                 If gint1LineFlag > 0 Then
                     intLineCount = intLineCount - 1
@@ -389,9 +388,9 @@ Partial Public Class CsvImportForm
             Catch ex As Exception
                 If gblnAutoRun = False Then
                     MsgBox("エラーファイルは使用中です。")
-                    gobjCommDB.psbログ出力ERR_LOG(gstrPGMID, ("エラーファイルは使用中です。"), Nothing)
+                    gobjCommDB.psbログ出力ERR_LOG(gstrPGMID, "エラーファイルは使用中です。", Nothing)
                 Else
-                    gobjCommDB.psbログ出力ERR_LOG(gstrPGMID, ("エラーファイルは使用中です。"), Nothing)
+                    gobjCommDB.psbログ出力ERR_LOG(gstrPGMID, "エラーファイルは使用中です。", Nothing)
                 End If
                 Return False
             End Try

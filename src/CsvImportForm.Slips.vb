@@ -11,93 +11,91 @@ Partial Public Class CsvImportForm
     '機能：　データを１レコードごとに書き出す
     '備考：  なし
     Private Sub subSITZM_Set(ByVal intLine As Integer)
-        Dim intIdx As Integer
 
         ' The slot written is gintWriteLine, which this routine never advances, so the caller must
         ' set it for each line. ReDim Preserve grows gudtM to that index and keeps the lines
         ' already written.
         ReDim Preserve gudtM(gintWriteLine)
 
-        intIdx = intLine
-        gudtM(gintWriteLine).intLine = gudtSITZM(intIdx).mintGYO
-        gudtM(gintWriteLine).lngTANTO = gudtSITZM(intIdx).mlngTANTO
-        gudtM(gintWriteLine).intMAKER = gudtSITZM(intIdx).mintMaker
-        gudtM(gintWriteLine).intBUMON = gudtSITZM(intIdx).mintBUMON
-        gudtM(gintWriteLine).lngJAN = gudtSITZM(intIdx).mlngJAN
-        gudtM(gintWriteLine).intTOKUBAI = gudtSITZM(intIdx).mintTOKUBAI
-        gudtM(gintWriteLine).intHAHOU = gudtSITZM(intIdx).mintHAHOU
-        gudtM(gintWriteLine).intITAK = gudtSITZM(intIdx).mintITAK
-        gudtM(gintWriteLine).intTAXKUBN = gudtSITZM(intIdx).mintTAXKUBN
-        gudtM(gintWriteLine).decKOSU = gudtSITZM(intIdx).mdecKOSU
-        gudtM(gintWriteLine).decDKIN = gudtSITZM(intIdx).mdecDKIN
-        gudtM(gintWriteLine).decDKINS = gudtSITZM(intIdx).mdecDKINS
-        gudtM(gintWriteLine).decDKINN = gudtSITZM(intIdx).mdecDKINN
-        gudtM(gintWriteLine).decUKIN = gudtSITZM(intIdx).mdecUKIN
-        gudtM(gintWriteLine).decUKINS = gudtSITZM(intIdx).mdecUKINS
-        gudtM(gintWriteLine).decUKINN = gudtSITZM(intIdx).mdecUKINN
-        gudtM(gintWriteLine).decDKEI = gudtSITZM(intIdx).mdecDKEI
-        gudtM(gintWriteLine).decDKEIS = gudtSITZM(intIdx).mdecDKEIS
-        gudtM(gintWriteLine).decDKEIN = gudtSITZM(intIdx).mdecDKEIN
-        gudtM(gintWriteLine).decUKEI = gudtSITZM(intIdx).mdecUKEI
-        gudtM(gintWriteLine).decUKEIS = gudtSITZM(intIdx).mdecUKEIS
-        gudtM(gintWriteLine).decUKEIN = gudtSITZM(intIdx).mdecUKEIN
-        gudtM(gintWriteLine).decDKEI = gudtSITZM(intIdx).mdecDKEI
-        gudtM(gintWriteLine).decDKEIS = gudtSITZM(intIdx).mdecDKEIS
-        gudtM(gintWriteLine).intZKOSIN = gudtSITZM(intIdx).mintZKOUSIN
+        gudtM(gintWriteLine).intLine = gudtSITZM(intLine).mintGYO
+        gudtM(gintWriteLine).lngTANTO = gudtSITZM(intLine).mlngTANTO
+        gudtM(gintWriteLine).intMAKER = gudtSITZM(intLine).mintMaker
+        gudtM(gintWriteLine).intBUMON = gudtSITZM(intLine).mintBUMON
+        gudtM(gintWriteLine).lngJAN = gudtSITZM(intLine).mlngJAN
+        gudtM(gintWriteLine).intTOKUBAI = gudtSITZM(intLine).mintTOKUBAI
+        gudtM(gintWriteLine).intHAHOU = gudtSITZM(intLine).mintHAHOU
+        gudtM(gintWriteLine).intITAK = gudtSITZM(intLine).mintITAK
+        gudtM(gintWriteLine).intTAXKUBN = gudtSITZM(intLine).mintTAXKUBN
+        gudtM(gintWriteLine).decKOSU = gudtSITZM(intLine).mdecKOSU
+        gudtM(gintWriteLine).decDKIN = gudtSITZM(intLine).mdecDKIN
+        gudtM(gintWriteLine).decDKINS = gudtSITZM(intLine).mdecDKINS
+        gudtM(gintWriteLine).decDKINN = gudtSITZM(intLine).mdecDKINN
+        gudtM(gintWriteLine).decUKIN = gudtSITZM(intLine).mdecUKIN
+        gudtM(gintWriteLine).decUKINS = gudtSITZM(intLine).mdecUKINS
+        gudtM(gintWriteLine).decUKINN = gudtSITZM(intLine).mdecUKINN
+        gudtM(gintWriteLine).decDKEI = gudtSITZM(intLine).mdecDKEI
+        gudtM(gintWriteLine).decDKEIS = gudtSITZM(intLine).mdecDKEIS
+        gudtM(gintWriteLine).decDKEIN = gudtSITZM(intLine).mdecDKEIN
+        gudtM(gintWriteLine).decUKEI = gudtSITZM(intLine).mdecUKEI
+        gudtM(gintWriteLine).decUKEIS = gudtSITZM(intLine).mdecUKEIS
+        gudtM(gintWriteLine).decUKEIN = gudtSITZM(intLine).mdecUKEIN
+        gudtM(gintWriteLine).decDKEI = gudtSITZM(intLine).mdecDKEI
+        gudtM(gintWriteLine).decDKEIS = gudtSITZM(intLine).mdecDKEIS
+        gudtM(gintWriteLine).intZKOSIN = gudtSITZM(intLine).mintZKOUSIN
 
 
-        gudtM(gintWriteLine).strHINBAN = gudtSITZM(intIdx).mstrHINBAN
-        gudtM(gintWriteLine).intCOLONO = gudtSITZM(intIdx).mintCOLONO
-        gudtM(gintWriteLine).intSIZENO = gudtSITZM(intIdx).mintSIZENO
-        gudtM(gintWriteLine).intKISETU = gudtSITZM(intIdx).mintKISETU
-        gudtM(gintWriteLine).strCOLONAME = gudtSITZM(intIdx).mstrCOLOR
-        gudtM(gintWriteLine).strSIZENAME = gudtSITZM(intIdx).mstrSSIZE
+        gudtM(gintWriteLine).strHINBAN = gudtSITZM(intLine).mstrHINBAN
+        gudtM(gintWriteLine).intCOLONO = gudtSITZM(intLine).mintCOLONO
+        gudtM(gintWriteLine).intSIZENO = gudtSITZM(intLine).mintSIZENO
+        gudtM(gintWriteLine).intKISETU = gudtSITZM(intLine).mintKISETU
+        gudtM(gintWriteLine).strCOLONAME = gudtSITZM(intLine).mstrCOLOR
+        gudtM(gintWriteLine).strSIZENAME = gudtSITZM(intLine).mstrSSIZE
         ' Only an error flag of 1 sets intERR to 99999999. Otherwise intERR keeps whatever the
         ' slot already holds.
-        If gudtSITZM(intIdx).mintERR = 1 Then
+        If gudtSITZM(intLine).mintERR = 1 Then
             gudtM(gintWriteLine).intERR = 99999999
         End If
 
         ' The key fields are overwritten on every call, so after a slip's last line the key holds
         ' that line's values.
         gudtKEY.intKAISYA = gintIni会社
-        gudtKEY.intS_DATE = gudtSITZM(intIdx).mintSDATE
+        gudtKEY.intS_DATE = gudtSITZM(intLine).mintSDATE
 
-        gudtKEY.intTENPO = gudtSITZM(intIdx).mintTENPO
-        gudtKEY.intKUBN = gudtSITZM(intIdx).mintKUBN
-        gudtKEY.intSIIRE = gudtSITZM(intIdx).mintSIIRE
-        gudtKEY.intDDATE = gudtSITZM(intIdx).mintDDATE
-        gudtKEY.intDENP = gudtSITZM(intIdx).mintDENP
-        gudtKEY.intCYOUAI = gudtSITZM(intIdx).mintTYOUAI
+        gudtKEY.intTENPO = gudtSITZM(intLine).mintTENPO
+        gudtKEY.intKUBN = gudtSITZM(intLine).mintKUBN
+        gudtKEY.intSIIRE = gudtSITZM(intLine).mintSIIRE
+        gudtKEY.intDDATE = gudtSITZM(intLine).mintDDATE
+        gudtKEY.intDENP = gudtSITZM(intLine).mintDENP
+        gudtKEY.intCYOUAI = gudtSITZM(intLine).mintTYOUAI
 
         ' The person in charge is also overwritten each call, so the last line's value is kept.
-        gudtT.lngTANTO = gudtSITZM(intIdx).mlngTANTO
+        gudtT.lngTANTO = gudtSITZM(intLine).mlngTANTO
         ' Quantity and amount totals accumulate across calls and nothing here clears them, so
         ' gudtT must be reset before a new slip starts.
-        gudtT.decTKOSU = gudtT.decTKOSU + gudtSITZM(intIdx).mdecKOSU
+        gudtT.decTKOSU = gudtT.decTKOSU + gudtSITZM(intLine).mdecKOSU
 
-        gudtT.decTDKEI = gudtT.decTDKEI + gudtSITZM(intIdx).mdecDKEI
-        gudtT.decTDKEIS = gudtT.decTDKEIS + gudtSITZM(intIdx).mdecDKEIS
-        gudtT.decTDKEIN = gudtT.decTDKEIN + gudtSITZM(intIdx).mdecDKEIN
+        gudtT.decTDKEI = gudtT.decTDKEI + gudtSITZM(intLine).mdecDKEI
+        gudtT.decTDKEIS = gudtT.decTDKEIS + gudtSITZM(intLine).mdecDKEIS
+        gudtT.decTDKEIN = gudtT.decTDKEIN + gudtSITZM(intLine).mdecDKEIN
 
-        gudtT.decTUKEI = gudtT.decTUKEI + gudtSITZM(intIdx).mdecUKEI
-        gudtT.decTUKEIS = gudtT.decTUKEIS + gudtSITZM(intIdx).mdecUKEIS
-        gudtT.decTUKEIN = gudtT.decTUKEIN + gudtSITZM(intIdx).mdecUKEIN
+        gudtT.decTUKEI = gudtT.decTUKEI + gudtSITZM(intLine).mdecUKEI
+        gudtT.decTUKEIS = gudtT.decTUKEIS + gudtSITZM(intLine).mdecUKEIS
+        gudtT.decTUKEIN = gudtT.decTUKEIN + gudtSITZM(intLine).mdecUKEIN
 
         ' Tax types 0, 1 and 2 each add to their own bucket. For example, DKEI 100 at type 0 plus
         ' 50 at type 2 gives TDKEI 150, SZEI_TAISYO_D 100 and HZEI_TAISYO_D 50. Any other type
         ' counts in the totals but in no bucket.
-        If gudtSITZM(intIdx).mintTAXKUBN = 0 Then
-            gudtT.decSZEI_TAISYO_D = gudtT.decSZEI_TAISYO_D + gudtSITZM(intIdx).mdecDKEI
-            gudtT.decSZEI_TAISYO_U = gudtT.decSZEI_TAISYO_U + gudtSITZM(intIdx).mdecUKEI
+        If gudtSITZM(intLine).mintTAXKUBN = 0 Then
+            gudtT.decSZEI_TAISYO_D = gudtT.decSZEI_TAISYO_D + gudtSITZM(intLine).mdecDKEI
+            gudtT.decSZEI_TAISYO_U = gudtT.decSZEI_TAISYO_U + gudtSITZM(intLine).mdecUKEI
         End If
-        If gudtSITZM(intIdx).mintTAXKUBN = 1 Then
-            gudtT.decUZEI_TAISYO_D = gudtT.decUZEI_TAISYO_D + gudtSITZM(intIdx).mdecDKEI
-            gudtT.decUZEI_TAISYO_U = gudtT.decUZEI_TAISYO_U + gudtSITZM(intIdx).mdecUKEI
+        If gudtSITZM(intLine).mintTAXKUBN = 1 Then
+            gudtT.decUZEI_TAISYO_D = gudtT.decUZEI_TAISYO_D + gudtSITZM(intLine).mdecDKEI
+            gudtT.decUZEI_TAISYO_U = gudtT.decUZEI_TAISYO_U + gudtSITZM(intLine).mdecUKEI
         End If
-        If gudtSITZM(intIdx).mintTAXKUBN = 2 Then
-            gudtT.decHZEI_TAISYO_D = gudtT.decHZEI_TAISYO_D + gudtSITZM(intIdx).mdecDKEI
-            gudtT.decHZEI_TAISYO_U = gudtT.decHZEI_TAISYO_U + gudtSITZM(intIdx).mdecUKEI
+        If gudtSITZM(intLine).mintTAXKUBN = 2 Then
+            gudtT.decHZEI_TAISYO_D = gudtT.decHZEI_TAISYO_D + gudtSITZM(intLine).mdecDKEI
+            gudtT.decHZEI_TAISYO_U = gudtT.decHZEI_TAISYO_U + gudtSITZM(intLine).mdecUKEI
         End If
 
         ' Discount, shipping and tax are zeroed on every line, so subSITZT_Set must run after the
@@ -115,12 +113,9 @@ Partial Public Class CsvImportForm
     ''' </summary>
     Private Sub subSITZT_Set(ByVal intLine As Integer)
 
-        Dim intIdx As Integer
-        intIdx = intLine
-
-        gudtT.decNEBIKI = gudtSITZM(intIdx).mdecNEBIK
-        gudtT.decSORYO = gudtSITZM(intIdx).mdecSORYO
-        gudtT.decTAXKIN = gudtSITZM(intIdx).mdecTAXKIN
+        gudtT.decNEBIKI = gudtSITZM(intLine).mdecNEBIK
+        gudtT.decSORYO = gudtSITZM(intLine).mdecSORYO
+        gudtT.decTAXKIN = gudtSITZM(intLine).mdecTAXKIN
 
     End Sub
 
@@ -147,16 +142,14 @@ Partial Public Class CsvImportForm
             .mudtT = gudtT
             .mudtKey = gudtKEY
             .PintInsert_Gyo_Type = gintInsert_Gyo_Type
-            With gobjSITZ
-                ' When item 12's flag is non-zero, the person in charge is taken from mudtM(1), so
-                ' gudtM must have an element at index 1.
-                If gudt項目Data(12).intFlag = 0 Then
-                    .gblnUseDataTanto = False
-                Else
-                    .gblnUseDataTanto = True
-                    .mlngTANTO = .mudtM(1).lngTANTO
-                End If
-            End With
+            ' When item 12's flag is non-zero, the person in charge is taken from mudtM(1), so
+            ' gudtM must have an element at index 1.
+            If gudt項目Data(12).intFlag = 0 Then
+                .gblnUseDataTanto = False
+            Else
+                .gblnUseDataTanto = True
+                .mlngTANTO = .mudtM(1).lngTANTO
+            End If
             ' False from the insert is returned to the caller as an error.
             blnRtn = .FncSITZ_Insert_Syori()
         End With
@@ -275,7 +268,6 @@ Partial Public Class CsvImportForm
     Private Function FncPDFFile_Out() As Integer
 
         Dim intRtn As Integer
-        Dim strOutFile As String
 
         ' Full-width and ASCII spaces are stripped from the title. For example, "仕入 データ" with
         ' program ID "ABC" gives the file name "仕入データ_ABC.PDF".
@@ -287,7 +279,6 @@ Partial Public Class CsvImportForm
 
         gobjCommDB.pfcCSV_Write_Main()
 
-        strOutFile = gobjCommDB.mstrCSV_Write_File_Name
         intRtn = gobjCommDB.mintCSV_Write_Status
 
         ' Status 0, 1 and 2 map to messages 29, 21 and 22, and any other status to 20. If a lookup

@@ -49,7 +49,6 @@ Public Class FrmMK0391_定義保存
                     '保存ボタンの処理
                     If FncCheckFilePath() = True Then
                         Me.mblnOutFlag = True
-                        Me.mstrOutFileName = Me.mstrOutFileName
 
                         Me.Close()
                     End If
@@ -103,7 +102,6 @@ Public Class FrmMK0391_定義保存
             '保存ボタンの処理
             If FncCheckFilePath() = True Then
                 Me.mblnOutFlag = True
-                Me.mstrOutFileName = Me.mstrOutFileName
 
                 Me.Close()
             End If

@@ -64,7 +64,7 @@ Public Class FrmMK0391_選択
         gobjFileNameAry.Sort()
 
         mDBTable = New DataTable
-        mDBTable.Columns.Add("NM", Type.GetType("System.String"))
+        mDBTable.Columns.Add("NM", GetType(String))
         Dim strSplitFile() As String
         Dim FilePath As String
         For Each FilePath In gobjFileNameAry
