@@ -509,7 +509,7 @@ Partial Public Class CsvImportForm
                     If gudt項目Data(Y).intFlag = 1 AndAlso _
                        gudt項目Data(Y).intColam = X + 1 Then
 
-                        If FncCSV_Data_Check_Main(intLine, Y, Replace(strTmp(X), Chr(34), "")) = True Then
+                        If FncCSV_Data_Check_Main(intLine, Y, Replace(strTmp(X), ControlChars.Quote, "")) = True Then
                         Else
                             blnOK = False
                             Exit For

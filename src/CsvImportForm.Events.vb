@@ -252,11 +252,10 @@ Partial Public Class CsvImportForm
         If e.KeyCode = Keys.ShiftKey Then
             Call CntFP.cntsubFP_Disp(2)
 
-        ElseIf e.KeyCode >= 112 And e.KeyCode <= 135 Then
+        ElseIf e.KeyCode >= Keys.F1 And e.KeyCode <= Keys.F24 Then
 
-            ' Key codes 112 to 135 are F1 to F24 in the Keys enumeration. Subtracting 111 gives
-            ' slots 1 to 24, for example F10 (121) gives slot 10.
-            Call CntFP.cntFkey_Down_Chk(e.KeyCode - 111)
+            ' F1 to F24 follow each other in the Keys enumeration, so they give slots 1 to 24.
+            Call CntFP.cntFkey_Down_Chk(e.KeyCode - Keys.F1 + 1)
 
         ElseIf e.KeyCode = Keys.Home Then
 
