@@ -368,7 +368,6 @@ Partial Public Class CsvImportForm
 
         Dim strData() As String
         Dim intLine As Integer
-        Dim intHeadLine As Integer
 
         blnOK = True
 
@@ -383,8 +382,6 @@ Partial Public Class CsvImportForm
         gintOK_Co = 0
         gintOKNG_Co = 0
         gintNG_Co = 0
-
-        intHeadLine = 0
 
         ' Results of any earlier run are dropped here; the error export reads only this array.
         ReDim gudtSITZM(0)

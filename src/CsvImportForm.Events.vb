@@ -505,8 +505,6 @@ Partial Public Class CsvImportForm
                 Call CntFP.cntsubFP_Disp(1)
         End Select
 
-        e = 0
-
     End Sub
 
     '--------------------------------------------------------
